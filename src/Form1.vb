@@ -107,11 +107,46 @@ Public Class Form1
     Public Sub PlayMusic()
         If Played = True Then wmp.play()
     End Sub
+    ''' <summary>
+    ''' Starts a level. The map is read afresh each time because the game writes into it, and Man
+    ''' because Drunk replaces it. The view is placed so that the player stands in column 11 and
+    ''' row 8, where the Go* routines scroll, as far as the map allows.
+    ''' </summary>
+    Public Sub NewGame(ByVal Music As String, ByVal MapFile As String)
+        Dim Pic = Function(Name As String) New Bitmap(IO.Path.GetFullPath(".\Pics\" & Name & ".png"))
+        Map = New Bitmap(IO.Path.GetFullPath(MapFile))
+        KIR = Pic("KIR") : GRO = Pic("GRO") : Bonus = Pic("Bonus") : Grib = Pic("Grib") : Bed1 = Pic("Bed1") : Bed2 = Pic("Bed2") : Sleep1 = Pic("Sleep1") : Sleep2 = Pic("Sleep2")
+        Trava = Pic("Trava") : Danger = Pic("Danger") : Stone = Pic("Stone") : Hlth = Pic("Hlth") : Musor = Pic("Musor") : Wood = Pic("Wood") : BreakWood = Pic("BreakWood") : Axe = Pic("Axe")
+        Man = Pic("Man") : Man1 = Pic("Man1") : Man2 = Pic("Man2") : Man3 = Pic("Man3")
+        BonusCount() : If GRIBCount <> BOTTLECount Then Exit Sub
+        Bonuses = GRIBCount : Statistic()
+        BCount = 0 : Vipil_Zakusil = True : Health = 10 : BreakStone = 0 : CrashWood = False : SoundDrunk = False : Look = False : Paused = False : GameTime = 300
+        Label1.Text = "Здоровье: " & Health * 10 & "%"
+        Label2.Text = "Выпито и закушено: " & BCount & " из " & Bonuses
+        Label3.Text = "Уровень " & Level & ". Выпей, закуси и иди спать!"
+        Label4.Text = "Осталось секунд: " & GameTime
+        Label6.Text = "Трезвый, как стекло"
+        Label13.Text = "Топоров: " & BreakStone
+        Dim X As Integer, Y As Integer
+        For X = 0 To Map.Width - 1
+            For Y = 0 To Map.Height - 1
+                Dim C As Color = Map.GetPixel(X, Y)
+                If C.R = 255 And C.G = 0 And C.B = 1 Then Cur = New Point(X, Y)
+            Next
+        Next
+        YOUWIN = Color.FromArgb(255, 0, 1) : Tmp = Color.White
+        WMax = Map.Width - 20 : HMax = Map.Height - 15
+        W = Max(0, Min(Cur.X - 10, WMax)) : H = Max(0, Min(Cur.Y - 7, HMax))
+        Drw(W, H)
+        wmp.currentMedia = wmp.newMedia(Music) : Played = True : PlayMusic()
+        ShowInfo(True) : Label5.Visible = False : Button1.Visible = False : Button3.Visible = False
+        KeyPreview = True : Timer1.Enabled = True : GameProcess = True
+    End Sub
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         wmp.currentMedia = wmp.newMedia(".\Sounds\Logo.mid")
         wmp.play()
 
-        Dim Logo As New Bitmap(".\Pics\Logo.png")
+        Dim Logo As New Bitmap(IO.Path.GetFullPath(".\Pics\Logo.png"))
         G.DrawImage(Logo, New Rectangle(0, 0, Logo.Width, Logo.Height))
         PictureBox1.BackgroundImage = MainBM
         Level = 1
@@ -283,6 +318,32 @@ Public Class Form1
         Th.Start()
         Label5.Visible = True
     End Sub
+    ''' <summary>
+    ''' Runs on Th, off the form's thread, so each change to a control or to MainBM goes through
+    ''' Me.Invoke. It starts level Level after READY!, or scrolls the end credits when no map is left.
+    ''' </summary>
+    Public Sub Ps()
+        If IO.File.Exists(".\Pics\" & Level & ".bmp") = False Then
+            Dim T As Bitmap = Nothing, Y As Integer
+            Me.Invoke(New MethodInvoker(Sub()
+                                            T = Titr() : Label5.Visible = False
+                                        End Sub))
+            For Y = PictureBox1.Height To -T.Height Step -2
+                Me.Invoke(New MethodInvoker(Sub()
+                                                G.Clear(Color.Black) : G.DrawImage(T, 0, Y) : PictureBox1.Refresh()
+                                            End Sub))
+                Thread.Sleep(25)
+            Next
+            Me.Invoke(New MethodInvoker(Sub() Button1.Visible = True))
+            Exit Sub
+        End If
+        Me.Invoke(New MethodInvoker(Sub()
+                                        Label5.ForeColor = Color.White : Label5.Text = "READY!" : Label5.Visible = True
+                                    End Sub))
+        Thread.Sleep(2000)
+        Music = ".\Sounds\" & Level & ".mid"
+        Me.Invoke(New MethodInvoker(Sub() NewGame(Music, ".\Pics\" & Level & ".bmp")))
+    End Sub
     Public Function Titr() As Bitmap
         Dim _End As String = My.Resources._End
         Dim F As New Font("Tahoma", 20, FontStyle.Bold Or FontStyle.Italic, GraphicsUnit.Pixel)
@@ -420,6 +481,14 @@ Public Class Form1
     End Sub
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Close()
+    End Sub
+    ''' <summary>
+    ''' Map view during a game: the view is saved in Back and the countdown stops, so the arrows
+    ''' scroll the view without moving the player until Label7_Click returns.
+    ''' </summary>
+    Private Sub Form1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
+        If GameProcess = False Then Exit Sub
+        Back = New Point(W, H) : Look = True : Label7.Visible = True : Timer1.Enabled = False
     End Sub
     Private Sub Label7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label7.Click
         Label7.Visible = False
