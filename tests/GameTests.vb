@@ -103,20 +103,21 @@ Public Class GameTests
     <Fact>
     Public Sub WinningLeadsToTheNextLevelAndAfterTheLastToTheCredits()
         Using Game As New GameForm
-            For Each Level In {2, 5}
-                Game.Play(20, 15, "@bm")
-                Game.Press(Keys.Right, 2)
-                Assert.Equal("Ты все слопал. Поспи...", Game.Label3.Text)
-                Assert.Equal(Color.FromArgb(255, 255, 1).ToArgb(), Game.Tile(17, 11))
-                Game.PressUntil(Keys.Down, Function() Game.Cur.Y = 11)
-                Game.PressUntil(Keys.Right, Function() Game.Label5.Visible)
-                Assert.Equal("READY!", Game.Label5.Text)
-                Assert.Equal(Color.FromArgb(100, 0, 0).ToArgb(), Game.Tile(17, 11))
-                Assert.Equal(Color.FromArgb(0, 100, 0).ToArgb(), Game.Tile(18, 11))
-                If Level = 5 Then Exit For
-                GameForm.WaitFor(Function() Game.Label2.Text = "Выпито и закушено: 0 из 5")
-                Assert.Equal(".\Sounds\2.mid", Game.Media.currentMedia)
-            Next
+            Dim WinATestLevel = Sub()
+                                    Game.Play(20, 15, "@bm")
+                                    Game.Press(Keys.Right, 2)
+                                    Assert.Equal("Ты все слопал. Поспи...", Game.Label3.Text)
+                                    Assert.Equal(Color.FromArgb(255, 255, 1).ToArgb(), Game.Tile(17, 11))
+                                    Game.PressUntil(Keys.Down, Function() Game.Cur.Y = 11)
+                                    Game.PressUntil(Keys.Right, Function() Game.Label5.Visible)
+                                    Assert.Equal("READY!", Game.Label5.Text)
+                                    Assert.Equal(Color.FromArgb(100, 0, 0).ToArgb(), Game.Tile(17, 11))
+                                    Assert.Equal(Color.FromArgb(0, 100, 0).ToArgb(), Game.Tile(18, 11))
+                                End Sub
+            WinATestLevel()
+            GameForm.WaitFor(Function() Game.Label2.Text = "Выпито и закушено: 0 из 5")
+            Assert.Equal(".\Sounds\2.mid", Game.Media.currentMedia)
+            WinATestLevel()
             GameForm.WaitFor(Function() Game.Button1.Visible, 30)
             Assert.False(Game.Label5.Visible)
         End Using
