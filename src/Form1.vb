@@ -307,14 +307,14 @@ Public Class Form1
             Drw(W, H)
             GameProcess = False
             Level += 1
-            P()
+            StartLevel()
         End If
     End Sub
     ''' <summary>
     ''' Th is kept so FormClosing can abort the thread.
     ''' </summary>
-    Friend Sub P()
-        Th = New Thread(AddressOf Ps)
+    Friend Sub StartLevel()
+        Th = New Thread(AddressOf LevelIntro)
         Th.Start()
         Label5.Visible = True
     End Sub
@@ -322,7 +322,7 @@ Public Class Form1
     ''' Runs on Th, off the form's thread, so each change to a control or to MainBM goes through
     ''' Me.Invoke. It starts level Level after READY!, or scrolls the end credits when no map is left.
     ''' </summary>
-    Public Sub Ps()
+    Public Sub LevelIntro()
         If IO.File.Exists(".\Pics\" & Level & ".bmp") = False Then
             Dim T As Bitmap = Nothing, Y As Integer
             Me.Invoke(New MethodInvoker(Sub()
@@ -390,7 +390,7 @@ Public Class Form1
         PictureBox4.Visible = YES
     End Sub
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
-        P()
+        StartLevel()
         Button3.Visible = False
         Label1.Focus()
     End Sub
