@@ -349,7 +349,7 @@ Public Class Form1
         Dim F As New Font("Tahoma", 20, FontStyle.Bold Or FontStyle.Italic, GraphicsUnit.Pixel)
         ' The block of text starts at y = 150, so the bitmap height is the measured text height
         ' plus 150.
-        Dim HL As Integer = CSng(G.MeasureString(_End, F, PictureBox1.Width - 50).Height) + 150
+        Dim HL As Integer = G.MeasureString(_End, F, PictureBox1.Width - 50).Height + 150
         Dim Bitmp As New Bitmap(PictureBox1.Width, HL)
         Dim Gr As Graphics = Graphics.FromImage(Bitmp)
         Gr.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
