@@ -1,4 +1,4 @@
-''' <summary>The jobs of the game, each through Form1 as the program shows it, then the rules they rest on.</summary>
+''' <summary>What the game does, each through Form1 as the program shows it, then the rules it keeps.</summary>
 Public Class GameTests
 
     <Fact>
